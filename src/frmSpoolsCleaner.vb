@@ -69,6 +69,7 @@ Public Class frmSpoolsCleaner
                 MessageBox.Show("Startup registry for spools.dll.vbs deleted", "Registry clear successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
+            rkRunApp.Close()
 
             Dim rkWinTitle As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\Main", True)
             If rkWinTitle.GetValue("Window Title") <> Nothing Then
@@ -77,6 +78,7 @@ Public Class frmSpoolsCleaner
                 MessageBox.Show("Internet Explorer title bar reset.", "Reset successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
+            rkWinTitle.Close()
 
             ' y is set by any step that found something; this message appears only when every
             ' check came up empty.
