@@ -12,7 +12,7 @@ Public Class frmSpoolsCleaner
     ''' <summary>
     ''' Drives are listed once at load, so a drive plugged in later is not offered until restart.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSpoolsCleaner_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim DS As DriveInfo
         Dim DSs() As DriveInfo = DriveInfo.GetDrives
         For Each DS In DSs
