@@ -23,9 +23,9 @@ Public Class frmSpoolsCleaner
     End Sub
 
     Private Sub btnClean_Click(sender As Object, e As EventArgs) Handles btnClean.Click
-        Dim y As Boolean
+        Dim infectionFound As Boolean
         Try
-            y = False
+            infectionFound = False
             For Each p As Process In Process.GetProcessesByName("explorer")
                 ' TerminateProcess returns nonzero on success; the call is retried until it
                 ' succeeds, with DoEvents keeping the form responsive.
@@ -37,7 +37,7 @@ Public Class frmSpoolsCleaner
             For Each w In Process.GetProcesses
                 ' ProcessName carries no ".exe" and is compared case-sensitively.
                 If w.ProcessName = "wscript" Then
-                    y = True
+                    infectionFound = True
                     w.Kill()
                     MessageBox.Show("Process killed.", "Process killed successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -46,7 +46,7 @@ Public Class frmSpoolsCleaner
 
             Dim spools As String = "C:\WINDOWS\spools.dll.vbs"
             If File.Exists(spools) Then
-                y = True
+                infectionFound = True
                 ' File.Delete fails on a read-only file, so attributes are reset first.
                 File.SetAttributes(spools, FileAttributes.Normal)
                 File.Delete(spools)
@@ -55,7 +55,7 @@ Public Class frmSpoolsCleaner
 
             Dim autorun As String = "C:\autorun.inf"
             If File.Exists(autorun) Then
-                y = True
+                infectionFound = True
                 File.SetAttributes(autorun, FileAttributes.Normal)
                 File.Delete(autorun)
                 MessageBox.Show(autorun & " deleted.", "File delete successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -64,7 +64,7 @@ Public Class frmSpoolsCleaner
 
             Dim rkRunApp As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             If rkRunApp.GetValue("Printers Spools") <> Nothing Then
-                y = True
+                infectionFound = True
                 rkRunApp.DeleteValue("Printers Spools")
                 MessageBox.Show("Startup registry for spools.dll.vbs deleted", "Registry clear successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -73,16 +73,16 @@ Public Class frmSpoolsCleaner
 
             Dim rkWinTitle As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\Main", True)
             If rkWinTitle.GetValue("Window Title") <> Nothing Then
-                y = True
+                infectionFound = True
                 rkWinTitle.DeleteValue("Window Title")
                 MessageBox.Show("Internet Explorer title bar reset.", "Reset successfully", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
             rkWinTitle.Close()
 
-            ' y is set by any step that found something; this message appears only when every
-            ' check came up empty.
-            If y = False Then
+            ' infectionFound is set by any step that found something; this message appears only
+            ' when every check came up empty.
+            If infectionFound = False Then
                 MessageBox.Show("No signs of infection found.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
