@@ -13,10 +13,10 @@ Public Class frmSpoolsCleaner
     ''' Drives are listed once at load, so a drive plugged in later is not offered until restart.
     ''' </summary>
     Private Sub frmSpoolsCleaner_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim DS As DriveInfo
-        Dim DSs() As DriveInfo = DriveInfo.GetDrives
-        For Each DS In DSs
-            Me.lstDrives.Items.Add(DS.Name)
+        Dim drive As DriveInfo
+        Dim drives() As DriveInfo = DriveInfo.GetDrives
+        For Each drive In drives
+            Me.lstDrives.Items.Add(drive.Name)
         Next
         ' The list is a DropDownList, so Text is always one of the drive names added above.
         Me.lstDrives.SelectedIndex = 0
